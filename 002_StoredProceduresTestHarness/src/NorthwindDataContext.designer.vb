@@ -187,8 +187,7 @@ End Function
  End Function
 
  Private Function LoadOrder_Details(ByVal Ord As Order) As System.Collections.Generic.IEnumerable(Of Order_Detail)
-   Dim details As System.Collections.Generic.IEnumerable(Of Order_Detail) = usp_GetOrder_DetailsByOrderID(Ord.OrderID)
-   Return details
+   Return usp_GetOrder_DetailsByOrderID(Ord.OrderID)
  End Function
 
  Private Function LoadCustomer(ByVal Ord As Order) As Customer
